@@ -21,7 +21,7 @@ Partial Public Class Dallalin_Form16
 #Region "Background Worker"
 
 
-    Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
 
         Dim BlnContinue As Boolean = True
         Dim index As Integer = 0
@@ -154,7 +154,7 @@ Partial Public Class Dallalin_Form16
         Try
             ' The template is decrypted into the temp folder for Crystal to load. It is deleted
             ' after the loop.
-            Dallalin_Class_EncryptDecrypt.Decrypt(sTemplatePath & "NewForm16_2009.Sef", TempReportPath, gDallalinProductID, False)
+            Dallalin_Class_EncryptDecrypt.Decrypt(sTemplatePath & "NewForm16_2009.Sef", TempReportPath, gSEFPassword, False)
             Application.DoEvents()
             report.Load(TempReportPath)
             Application.DoEvents()
@@ -203,7 +203,7 @@ Partial Public Class Dallalin_Form16
                         sPDFName = Trim(gSelectedRecs.Rows(i).Item("Email").ToString) & ".pdf"
                     Case "Employee Serial Number"
                         sPDFName = Trim(gSelectedRecs.Rows(i).Item("EmpCode").ToString) & ".pdf"
-                    Case "Employee PAN"
+                    Case "PAN"
                         sPDFName = Trim(gSelectedRecs.Rows(i).Item("PAN").ToString) & ".pdf"
                     Case "System"
                         ' With EmpCode "E101" and PAN "P1" the name becomes "E101[P1].pdf". With
@@ -304,14 +304,14 @@ Partial Public Class Dallalin_Form16
 
                 Application.DoEvents()
                 ' The remaining time is rows left times this record's time. For example, with 100
-                ' rows, 10 created and p = 3, that is (100 - 1 - 10) * 3 = 267 seconds.
-                If p > 0 Then dgvProcess.Rows(3).Cells(1).Value = SecondsToText((gSelectedRecs.Rows.Count - 1 - sRptCount) * p)
+                ' rows, 10 created and p = 3, that is (100 - 10) * 3 = 270 seconds.
+                If p > 0 Then dgvProcess.Rows(3).Cells(1).Value = SecondsToText((gSelectedRecs.Rows.Count - sRptCount) * p)
                 ' Both branches give the same finish time. AddMinutes takes a fractional value, so
-                ' 267 seconds becomes 4.45 minutes.
-                If ((gSelectedRecs.Rows.Count - 1 - sRptCount) * p > 60) Then
-                    dgvProcess.Rows(4).Cells(1).Value = Format(Now.AddMinutes((gSelectedRecs.Rows.Count - 1 - sRptCount) * p / 60), "hh:mm:ss tt")
+                ' 270 seconds becomes 4.5 minutes.
+                If ((gSelectedRecs.Rows.Count - sRptCount) * p > 60) Then
+                    dgvProcess.Rows(4).Cells(1).Value = Format(Now.AddMinutes((gSelectedRecs.Rows.Count - sRptCount) * p / 60), "hh:mm:ss tt")
                 Else
-                    dgvProcess.Rows(4).Cells(1).Value = Format(Now.AddSeconds((gSelectedRecs.Rows.Count - 1 - sRptCount) * p), "hh:mm:ss tt")
+                    dgvProcess.Rows(4).Cells(1).Value = Format(Now.AddSeconds((gSelectedRecs.Rows.Count - sRptCount) * p), "hh:mm:ss tt")
                 End If
                 dgvProcess.Rows(5).Cells(1).Value = SecondsToText(DateDiff(DateInterval.Second, StarTime, Now)) 'formating time
                 lblStatus.Text = "Form16 Created"
@@ -369,7 +369,7 @@ NextRecord:
         End Try
     End Sub
 
-    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         ' This runs after success, cancel or an exception alike.
         ParentForm.Close()
     End Sub

@@ -1,6 +1,32 @@
 Partial Class Dallalin_Form16
     Inherits System.Windows.Forms.UserControl
 
+    Public Sub New()
+        ' This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+        SystemStore = New SBWinCertStorage.TElWinCertStorage
+        Document = New SBPDF.TElPDFDocument
+        PublicKeyHandler = New SBPDFSecurity.TElPDFPublicKeySecurityHandler
+        CertStorage = New SBCustomCertStorage.TElMemoryCertStorage
+    End Sub
+
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
@@ -1257,4 +1283,63 @@ Partial Class Dallalin_Form16
         Me.PerformLayout()
 
     End Sub
+    Friend WithEvents GroupBox9 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkStampinAllPages As System.Windows.Forms.CheckBox
+    Friend WithEvents btnRemoveStamp As System.Windows.Forms.Button
+    Friend WithEvents PictureBoxStamp As System.Windows.Forms.PictureBox
+    Friend WithEvents btnBrowseStamp As System.Windows.Forms.Button
+    Friend WithEvents txtStampPath As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents btnSignImageBrowse As System.Windows.Forms.Button
+    Friend WithEvents GroupBox11 As System.Windows.Forms.GroupBox
+    Friend WithEvents Column3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents GroupBoxPFX As System.Windows.Forms.GroupBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lCertPassword As System.Windows.Forms.Label
+    Friend WithEvents btnBrowseCert As System.Windows.Forms.Button
+    Friend WithEvents IssuedTo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents IssuedBy As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Expiration As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents rbUseSystemCert As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox7 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents gbSigned As System.Windows.Forms.GroupBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents btnDestination As System.Windows.Forms.Button
+    Friend WithEvents gbUnsigned As System.Windows.Forms.GroupBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents btnSource As System.Windows.Forms.Button
+    Friend WithEvents GroupBox8 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents TxtForm16Dec0 As System.Windows.Forms.Label
+    Friend WithEvents TxtForm16Dec2 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkDedAmount As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShowGross As System.Windows.Forms.CheckBox
+    Friend WithEvents chkLogoinAll As System.Windows.Forms.CheckBox
+    Friend WithEvents gbDeductions As System.Windows.Forms.GroupBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents chk80Cert As System.Windows.Forms.CheckBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox10 As System.Windows.Forms.GroupBox
+    Friend WithEvents dgvSummary As System.Windows.Forms.DataGridView
+    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblPdfName As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
+    Friend WithEvents FolderBrowserDialog As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents openDialogCert As System.Windows.Forms.OpenFileDialog
 End Class

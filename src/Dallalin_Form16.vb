@@ -117,7 +117,7 @@ Partial Public Class Dallalin_Form16
             row("Form16_Note") = txtForm16Note.Text
             row("Form12BA_Note") = txtForm12BANote.Text
             row("PageFooterName") = UCase(Trim(txtFooterName.Text))
-            row("PdfName") = strUnmasked
+            row("PdfName") = cmbPdfName.Text
             row("IsShowTDSDeclaration") = chkPreEmplr.Checked
             row("TDSDeclaration") = txtTDSPrevDecText.Text
             row("Is12BAHeadsChanged") = 0
@@ -133,7 +133,7 @@ Partial Public Class Dallalin_Form16
         End Try
     End Sub
 
-    Private Sub FormPreForm16_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FormPreForm16_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         lblVersion.Text = "Version: " & GetExecutingAssembly.GetName.Version.ToString
         Me.Text = "Configure your Form 16"
         ' Needs the combo to hold at least four items, or this throws.
@@ -156,6 +156,8 @@ Partial Public Class Dallalin_Form16
     Public Sub fillExistingOptions()
         Try
 
+            ' Before anything is saved, the designer's defaults are saved and loaded back.
+            If Not File.Exists(gOptionsPath) Then SaveOptions()
             Dim Str As String = Load_Options()
             ' dt is assigned only when Load_Options returns an empty string; otherwise it keeps
             ' its earlier value.
@@ -165,12 +167,12 @@ Partial Public Class Dallalin_Form16
             txt12BAText1.Text = "I," & UCase(gAuthSignatory) & ", son / daughter of " & UCase(gAuthPersonFather) & ", working as " & UCase(gAuthPersonDesignation) & ", do hereby declare on behalf of " & UCase(DeductorName)
             ' An empty saved path falls back to a folder under the deductor's name.
             If dt.Rows(0)("SignedPDFPath").ToString = "" Then
-                tbDestFolder.Text = "C:\Dallalin\Form16\" & gdtDeductor.Rows(0)("NameofDeductorSellerEmployer").ToString & "\2009\Signed"
+                tbDestFolder.Text = "C:\Dallalin\Form16\" & gSchemaTableDeductor.Rows(0)("NameofDeductorSellerEmployer").ToString & "\2009\Signed"
             Else
                 tbDestFolder.Text = dt.Rows(0)("SignedPDFPath").ToString
             End If
             If dt.Rows(0)("UnsignedPDFPath").ToString = "" Then
-                tbSourceFolder.Text = "C:\Dallalin\Form16\" & gdtDeductor.Rows(0)("NameofDeductorSellerEmployer").ToString & "\2009\Unsigned"
+                tbSourceFolder.Text = "C:\Dallalin\Form16\" & gSchemaTableDeductor.Rows(0)("NameofDeductorSellerEmployer").ToString & "\2009\Unsigned"
             Else
                 tbSourceFolder.Text = dt.Rows(0)("UnsignedPDFPath").ToString
             End If
@@ -194,7 +196,7 @@ Partial Public Class Dallalin_Form16
             If dt.Rows(0)("IsSalaryAnnxOrTable") = True Then
                 rbAnAnnexure.Checked = True
             Else
-                rbAnnxAsTable.Checked = False
+                rbAnnxAsTable.Checked = True
             End If
             chk80G.Checked = dt.Rows(0)("Sec_80G")
             chk80GG.Checked = dt.Rows(0)("Sec_80GG")
@@ -212,10 +214,8 @@ Partial Public Class Dallalin_Form16
             txtTDSPrevDecText.Text = dt.Rows(0)("TDSDeclaration").ToString
             chkHCess.Checked = dt.Rows(0)("IsShowHCess")
             CheckBoxAddPassword.Checked = dt.Rows(0)("IsAddPwd")
-            ' When no signature image path is stored, the folders chosen above are replaced with
-            ' the generic paths in the Else branch.
-            If gdtDeductor IsNot Nothing AndAlso gdtDeductor.Rows(0)("SignImagePath").ToString <> "" Then
-                txtSignImagePath.Text = gdtDeductor.Rows(0)("SignImagePath").ToString
+            If gSchemaTableDeductor IsNot Nothing AndAlso gSchemaTableDeductor.Rows(0)("SignImagePath").ToString <> "" Then
+                txtSignImagePath.Text = gSchemaTableDeductor.Rows(0)("SignImagePath").ToString
                 If DisplayImageAtPanel() = True Then
                     ' After the image is shown, the path box gets a marker text instead of the
                     ' stored path.
@@ -225,9 +225,6 @@ Partial Public Class Dallalin_Form16
                     Me.txtSignImagePath.Text = ""
                     btnRemoveImage.Visible = False
                 End If
-            Else
-                tbSourceFolder.Text = "C:\Dallalin\Form16\2009\Unsigned"
-                tbDestFolder.Text = "C:\Dallalin\Form16\2009\Signed"
             End If
             Get_AH()
             Application.DoEvents()
@@ -287,8 +284,8 @@ Partial Public Class Dallalin_Form16
         For i = 0 To SystemStore.Count - 1
             DGCertList.Rows.Add()
             DGCertList.Item(0, i).Value = SystemStore.Certificates(i).SubjectName.CommonName
-            DGCertList.Item(1, i).Value = SystemStore.Certificates(i).SubjectName.CommonName
-            DGCertList.Item(2, i).Value = SystemStore.Certificates(i).SubjectName.CommonName
+            DGCertList.Item(1, i).Value = SystemStore.Certificates(i).IssuerName.CommonName
+            DGCertList.Item(2, i).Value = SystemStore.Certificates(i).ValidTo
         Next
 
     End Sub
@@ -502,5 +499,108 @@ Partial Public Class Dallalin_Form16
             MsgBox("Error: at encryption. Desc:" & ex.Message)
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' Shows the page of groupStage beside PictureBox1 and hides the others. A page that does not apply
+    ''' is passed over in the direction of the button pressed.
+    ''' </summary>
+    Public Sub ShowGroup()
+        Dim Pages() As GroupBox = {GroupBox1, GroupBox6, GroupBox8, GroupBox7, GroupBox3, GroupBox2, GroupBox5, GroupBox4, GroupBox10, GroupBox11}
+        If (groupStage = 3 And Not Check12BA.Checked) Or (groupStage = 6 And Not CheckDSC.Checked) Then
+            groupStage = groupStage + IIf(sWchbtnPressed = "Back", -1, 1)
+        End If
+        GroupBox9.Visible = False
+        For i = 0 To Pages.Length - 1
+            Pages(i).Visible = (i = groupStage - 1)
+        Next
+        Pages(groupStage - 1).SetBounds(PictureBox1.Right + 6, PictureBox1.Top, Panel1.Right - PictureBox1.Right - 6, PictureBox1.Height)
+        ButtonBack.Enabled = groupStage > 1
+        ButtonNext.Text = IIf(groupStage = 9, "&Create", "&Next >")
+        If groupStage = 9 Then FillSummary()
+    End Sub
+
+    Private Sub FillSummary()
+        dgvSummary.Rows.Clear()
+        dgvSummary.Rows.Add("Unsigned Form16 folder", tbSourceFolder.Text)
+        dgvSummary.Rows.Add("Signed Form16 folder", tbDestFolder.Text)
+        dgvSummary.Rows.Add("Sign forms", IIf(CheckDSC.Checked, "Yes", "No"))
+        If CheckDSC.Checked And rbUseCertFile.Checked Then dgvSummary.Rows.Add("Certificate", tbCert.Text)
+        If CheckDSC.Checked And rbUseSystemCert.Checked And DGCertList.CurrentRow IsNot Nothing Then dgvSummary.Rows.Add("Certificate", DGCertList.CurrentRow.Cells(0).Value)
+        dgvSummary.Rows.Add("Password field", IIf(CheckBoxAddPassword.Checked, cmbPwd.Text, "None"))
+        dgvSummary.Rows.Add("PDF name", cmbPdfName.Text)
+        dgvSummary.Rows.Add("Forms to create", "Form16" & IIf(Check12BA.Checked, ", Form 12BA", "") & IIf(CheckS10.Checked, ", Salary details", ""))
+        dgvSummary.Rows.Add("Employee records", gSelectedRecs.Rows.Count)
+    End Sub
+
+    Private Sub ButtonNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonNext.Click
+        sWchbtnPressed = "Next"
+        groupStage = groupStage + 1
+        ShowGroup()
+        ' Create, on the Summary page, saves the options and starts the worker on the Processing page.
+        If groupStage = 10 Then
+            SaveOptions()
+            ButtonNext.Enabled = False
+            ButtonBack.Enabled = False
+            ProgressBar1.Visible = True
+            dgvProcess.Rows.Clear()
+            For Each Header In {"Form16 created", "Total records", "Start time", "Remaining time", "Finish time", "Time elapsed"}
+                dgvProcess.Rows.Add(Header, "")
+            Next
+            BackgroundWorker1.RunWorkerAsync()
+        End If
+    End Sub
+
+    Private Sub ButtonBack_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonBack.Click
+        sWchbtnPressed = "Back"
+        groupStage = groupStage - 1
+        ShowGroup()
+    End Sub
+
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        If BackgroundWorker1.IsBusy Then
+            BackgroundWorker1.CancelAsync()
+        Else
+            ParentForm.Close()
+        End If
+    End Sub
+
+    Private Sub btnSource_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSource.Click
+        If FolderBrowserDialog.ShowDialog = DialogResult.OK Then tbSourceFolder.Text = FolderBrowserDialog.SelectedPath
+    End Sub
+
+    Private Sub btnDestination_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDestination.Click
+        If FolderBrowserDialog.ShowDialog = DialogResult.OK Then tbDestFolder.Text = FolderBrowserDialog.SelectedPath
+    End Sub
+
+    Private Sub btnBrowseCert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseCert.Click
+        If openDialogCert.ShowDialog = DialogResult.OK Then tbCert.Text = openDialogCert.FileName
+    End Sub
+
+    Private Sub CheckBoxAddPassword_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxAddPassword.CheckedChanged
+        cmbPwd.Enabled = CheckBoxAddPassword.Checked
+    End Sub
+
+    Private Sub CheckS10_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckS10.CheckedChanged
+        check17_1.Enabled = CheckS10.Checked
+        check17_2.Enabled = CheckS10.Checked
+        rbAnAnnexure.Enabled = CheckS10.Checked
+        rbAnnxAsTable.Enabled = CheckS10.Checked
+    End Sub
+
+    Private Sub btnSignImageBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSignImageBrowse.Click
+        If OpenFileDialog1.ShowDialog <> DialogResult.OK Then Exit Sub
+        PictureBox2.Image = Image.FromFile(OpenFileDialog1.FileName)
+        PictureBox2.Visible = True
+        txtSignImagePath.Text = OpenFileDialog1.FileName
+        gSchemaTableDeductor.Rows(0)("SignImagePath") = OpenFileDialog1.FileName
+        btnRemoveImage.Visible = True
+    End Sub
+
+    Private Sub btnRemoveImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveImage.Click
+        PictureBox2.Image = Nothing
+        txtSignImagePath.Text = ""
+        gSchemaTableDeductor.Rows(0)("SignImagePath") = DBNull.Value
+        btnRemoveImage.Visible = False
     End Sub
 End Class
