@@ -35,14 +35,16 @@ Friend Module Host
     End Sub
 
     ''' <summary>Shows the control for the example's deductor and employees, its files in a new folder.</summary>
-    Friend Function ShowControl(Optional ByVal Licensed As Boolean = True, Optional ByVal Change As Action(Of DataSet) = Nothing) As Dallalin_Form16
+    Friend Function ShowControl(Optional ByVal Licensed As Boolean = True, Optional ByVal Change As Action(Of DataSet) = Nothing, Optional ByVal SameFolder As Boolean = False) As Dallalin_Form16
         SBUtils.__Global.Licensed = Licensed
         Messages.Clear()
-        Folder = Path.Combine(Path.GetTempPath, "Form16Tests", Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(Folder)
-        gOptionsPath = Path.Combine(Folder, "Form16Options.xml")
-        gLogfile = Path.Combine(Folder, "Form16.log")
-        gAlterHeadingsXMLPath = Path.Combine(Folder, "Alter_Headings.xml")
+        If Not SameFolder Then
+            Folder = Path.Combine(Path.GetTempPath, "Form16Tests", Guid.NewGuid.ToString("N"))
+            Directory.CreateDirectory(Folder)
+            gOptionsPath = Path.Combine(Folder, "Form16Options.xml")
+            gLogfile = Path.Combine(Folder, "Form16.log")
+            gAlterHeadingsXMLPath = Path.Combine(Folder, "Alter_Headings.xml")
+        End If
         Dim Data As New DataSet
         Data.ReadXml(DataFile)
         If Change IsNot Nothing Then Change(Data)
@@ -72,6 +74,8 @@ Friend Module Host
 
     ''' <summary>Runs the wizard from its first page to Create, and waits until the host form closes.</summary>
     Friend Sub CreateForms(ByVal Form16 As Dallalin_Form16)
+        Form16.tbSourceFolder.Text = Path.Combine(Folder, "Unsigned")
+        Form16.tbDestFolder.Text = Path.Combine(Folder, "Signed")
         Dim HostForm = Form16.ParentForm
         For Page = 1 To 10
             If HostForm.Visible Then Form16.ButtonNext.PerformClick()
