@@ -296,7 +296,7 @@ Namespace SBPDF
             SignatureList.Clear()
             Try
                 _Encrypted = New PdfReader(Source).IsEncrypted
-            Catch ex As iTextSharp.text.exceptions.BadPasswordException
+            Catch ex As iTextSharp.text.pdf.BadPasswordException
                 _Encrypted = True
             End Try
         End Sub
@@ -357,7 +357,16 @@ Namespace SBPDF
             Appearance.PreClose(Exclusions)
 
             Dim HashName = If(Handler.HashAlgorithm = SBUtils.SB_ALGORITHM_DGST_SHA256, "SHA-256", "SHA-1")
-            Dim Hash = DigestUtilities.CalculateDigest(HashName, SBUtils.ReadAll(Appearance.RangeStream))
+            ' The signed ranges, read to their end, which a read of -1 marks.
+            Dim Digest = DigestUtilities.GetDigest(HashName)
+            Dim Ranges = Appearance.RangeStream
+            Dim Buffer(8191) As Byte
+            Dim Count = Ranges.Read(Buffer, 0, Buffer.Length)
+            Do While Count > 0
+                Digest.BlockUpdate(Buffer, 0, Count)
+                Count = Ranges.Read(Buffer, 0, Buffer.Length)
+            Loop
+            Dim Hash = DigestUtilities.DoFinal(Digest)
             Dim Pkcs7 As New PdfPkcs7(Signer.PrivateKey, {Signer.Certificate}, Nothing, HashName, False)
             Dim Attributes = PdfPkcs7.GetAuthenticatedAttributeBytes(Hash, Signature.SigningTime, Nothing)
             Pkcs7.Update(Attributes, 0, Attributes.Length)

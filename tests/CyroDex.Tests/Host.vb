@@ -124,7 +124,7 @@ Friend Module Host
         Builder.SetNotAfter(New Date(2031, 3, 31))
         Builder.SetPublicKey(Key.Public)
         Dim Certificate = Builder.Generate(New Asn1SignatureFactory("SHA256WithRSA", Key.Private))
-        Dim Store = New Pkcs12StoreBuilder().Build
+        Dim Store = New Pkcs12StoreBuilder().SetUseDerEncoding(True).Build
         Store.SetKeyEntry(CommonName, New AsymmetricKeyEntry(Key.Private), {New X509CertificateEntry(Certificate)})
         Dim FileName = Path.Combine(Folder, CommonName & ".pfx")
         Using Output = File.Create(FileName)
