@@ -85,6 +85,7 @@ Friend Module Host
     End Sub
 
     Private Sub AnswerMessageBoxes(ByVal State As Object)
+        If Not Threading.Monitor.TryEnter(Answered) Then Exit Sub
         Try
             For Each Box In Application.OpenForms.Cast(Of Form).Where(Function(Shown) Shown.GetType.Name = "MessageBoxForm").ToArray
                 If Answered.Contains(Box) OrElse Not Box.IsHandleCreated Then Continue For
@@ -98,6 +99,8 @@ Friend Module Host
             Next
         Catch ex As InvalidOperationException
             ' The forms changed while they were read; the next tick reads them again.
+        Finally
+            Threading.Monitor.Exit(Answered)
         End Try
     End Sub
 

@@ -116,11 +116,15 @@ Public Class SigningTests
         Form16.tbCertPassword.Text = "secret"
         Form16.CheckBoxAddPassword.Checked = True
         Form16.cmbPwd.Text = "PAN"
+        Form16.chkShowSignOnAllPages.Checked = True
         CreateForms(Form16)
         For Each Employee In {"E002[BCDPD2345G]", "E003[CDEPS3456H]"}
             Dim Signed = Path.Combine(Folder, "Signed", Employee & ".pdf")
             Assert.Throws(Of BadPasswordException)(Function() New PdfReader(Signed))
-            Assert.Equal("Ravi Kumar Mehta", VerifiedSigner(New PdfReader(Signed, Encoding.UTF8.GetBytes(Employee.Substring(5, 10)))))
+            Dim Reader As New PdfReader(Signed, Encoding.UTF8.GetBytes(Employee.Substring(5, 10)))
+            Assert.Equal("Ravi Kumar Mehta", VerifiedSigner(Reader))
+            ' The signature's appearance is drawn on the second page too.
+            Assert.Contains(" Do", Encoding.ASCII.GetString(Reader.GetPageContent(2)))
         Next
         Assert.Equal("CDEPS3456H", Form16.Dallalin_Output.Rows(1)("Password"))
     End Sub
