@@ -17,9 +17,8 @@ Imports iTextSharp.text.pdf
 ''' the PDFs that it writes.
 ''' </summary>
 Friend Module Host
-    ' The text of every message box shown, and the button that answers them.
+    ' The text of every message box shown; each is answered "No" where it asks, else with its one button.
     Friend ReadOnly Messages As New List(Of String)
-    Friend Answer As String = "No"
     Private ReadOnly Answered As New HashSet(Of Form)
     Private ReadOnly Watcher As New Threading.Timer(AddressOf AnswerMessageBoxes, Nothing, 100, 100)
     Friend ReadOnly DataFile As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "employees.xml")
@@ -90,7 +89,7 @@ Friend Module Host
             For Each Box In Application.OpenForms.Cast(Of Form).Where(Function(Shown) Shown.GetType.Name = "MessageBoxForm").ToArray
                 If Answered.Contains(Box) OrElse Not Box.IsHandleCreated Then Continue For
                 Dim Buttons = DirectCast(Box.GetType.GetField("buttons", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box), Button()).Where(Function(Shown) Shown IsNot Nothing)
-                Dim Chosen = If(Buttons.FirstOrDefault(Function(Shown) Shown.Text = Answer), Buttons.First)
+                Dim Chosen = If(Buttons.FirstOrDefault(Function(Shown) Shown.Text = "No"), Buttons.First)
                 SyncLock Messages
                     Messages.Add(Box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box))
                 End SyncLock

@@ -1,7 +1,12 @@
 Public Class ReportTests
     <Fact>
     Public Sub GenerateForm16WritesTheEmployeesFormWithTheOptions()
-        Dim Form16 = ShowControl()
+        Dim Form16 = ShowControl(Change:=Sub(Data)
+                                             Dim Heads As New DataTable("Alter_Headings")
+                                             Heads.Columns.Add("PerquisiteHead")
+                                             Heads.Rows.Add("Value of perquisites, altered")
+                                             Heads.WriteXml(gAlterHeadingsXMLPath, XmlWriteMode.WriteSchema)
+                                         End Sub)
         Form16.txtFooterName.Text = "Sunrise payroll"
         Form16.SaveOptions()
         Assert.True(GetOptions())
@@ -13,6 +18,7 @@ Public Class ReportTests
         Assert.Contains("(PageFooterName: SUNRISE PAYROLL)", Text)
         Assert.Contains("(AYear: 2010-11)", Text)
         Assert.Contains("(PreEmplrIncome: " & gPreEmplrIncome & ")", Text)
+        Assert.Contains("(PerquisiteHead: Value of perquisites, altered)", Text)
         ' Without its template the report is not made, and the error comes back as text.
         report.Close()
         Assert.Contains("Load report failed", GenerateForm16("E003", Path.Combine(Folder, "E003.pdf")))
