@@ -47,6 +47,7 @@ Public Class ReportTests
         Assert.True(Form16.check17_1.Checked)
         Assert.Equal("PAN", Form16.cmbPdfName.Text)
         Assert.Equal("Date of Birth", Form16.cmbPwd.Text)
+        Assert.True(Form16.cmbPwd.Enabled)
         Assert.Equal(Path.Combine(Folder, "Unsigned"), Form16.tbSourceFolder.Text)
         Assert.Equal(Path.Combine(Folder, "Signed"), Form16.tbDestFolder.Text)
         Assert.True(GetOptions())

@@ -6,7 +6,10 @@ Public Class WizardTests
         Assert.False(Form16.GroupBox6.Visible)
         Assert.False(Form16.ButtonBack.Enabled)
         Assert.Equal("Version: 1.0.0.0", Form16.lblVersion.Text)
-        Form16.ParentForm.Close()
+        ' With no run going, Cancel closes the host form.
+        Dim HostForm = Form16.ParentForm
+        Form16.btnCancel.PerformClick()
+        Assert.False(HostForm.Visible)
     End Sub
 
     Private Shared Function ShownPage(ByVal Form16 As Dallalin_Form16) As String
