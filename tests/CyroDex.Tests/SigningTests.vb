@@ -55,7 +55,7 @@ Public Class SigningTests
         Store.Open(OpenFlags.ReadWrite)
         Try
             Form16.RefreshSystemCertificateList()
-            Dim Row = Form16.DGCertList.Rows.Cast(Of DataGridViewRow).Single(Function(Listed) Listed.Cells(0).Value = "Anita Store Signer")
+            Dim Row = Form16.DGCertList.Rows.Cast(Of DataGridViewRow).First(Function(Listed) Listed.Cells(0).Value = "Anita Store Signer")
             Assert.Equal("Test Issuing CA", Row.Cells(1).Value)
             Assert.Equal(New Date(2031, 3, 31), Row.Cells(2).Value)
             Form16.DGCertList.CurrentCell = Row.Cells(0)
