@@ -76,10 +76,16 @@ Friend Module Host
         Form16.tbSourceFolder.Text = Path.Combine(Folder, "Unsigned")
         Form16.tbDestFolder.Text = Path.Combine(Folder, "Signed")
         Dim HostForm = Form16.ParentForm
+        Dim Worked As New Threading.ManualResetEvent(False)
+        AddHandler Form16.BackgroundWorker1.DoWork, Sub() Worked.Set()
         For Page = 1 To 10
-            If HostForm.Visible Then Form16.ButtonNext.PerformClick()
+            Form16.ButtonNext.PerformClick()
+            If Form16.BackgroundWorker1.IsBusy Then Exit For
             Application.DoEvents()
         Next
+        ' The worker sets the controls from its own thread, and Mono's painting breaks when the UI thread
+        ' paints at the same time, so the UI thread waits without painting until the worker is done.
+        Worked.WaitOne(TimeSpan.FromSeconds(60))
         WaitFor(Function() Not HostForm.Visible)
     End Sub
 
@@ -117,7 +123,13 @@ Friend Module Host
     Friend Function NewPfx(ByVal CommonName As String) As String
         Dim Generator As New RsaKeyPairGenerator
         Generator.Init(New KeyGenerationParameters(New SecureRandom, 2048))
-        Dim Key = Generator.GenerateKeyPair
+        ' Mono's store loses a private key whose numbers are shorter than their full length, so such keys are drawn again.
+        Dim Key As AsymmetricCipherKeyPair
+        Dim Numbers As Parameters.RsaPrivateCrtKeyParameters
+        Do
+            Key = Generator.GenerateKeyPair
+            Numbers = Key.Private
+        Loop Until Numbers.Exponent.BitLength > 2040 And {Numbers.P, Numbers.Q, Numbers.DP, Numbers.DQ, Numbers.QInv}.All(Function(Number) Number.BitLength > 1016)
         Dim Builder As New Org.BouncyCastle.X509.X509V3CertificateGenerator
         Builder.SetSerialNumber(BigInteger.ValueOf(Now.Ticks))
         Builder.SetSubjectDN(New X509Name("CN=" & CommonName))
