@@ -13,6 +13,13 @@ Public Class SigningTests
         Return Pdf
     End Function
 
+    ' Signs with a new PFX file for the name given.
+    Private Shared Sub UseCertificateFile(ByVal Form16 As Dallalin_Form16, ByVal CommonName As String)
+        Form16.rbUseCertFile.Checked = True
+        Form16.tbCert.Text = NewPfx(CommonName)
+        Form16.tbCertPassword.Text = "secret"
+    End Sub
+
     ' The one signature's signer, checked to verify, and where its widget stands.
     Private Shared Function VerifiedSigner(ByVal Reader As PdfReader) As String
         Dim Name = Reader.AcroFields.GetSignatureNames.Single
@@ -25,9 +32,7 @@ Public Class SigningTests
     <Fact>
     Public Sub SignsAndEncryptsWithACertificateFile()
         Dim Form16 = ShowControl()
-        Form16.rbUseCertFile.Checked = True
-        Form16.tbCert.Text = NewPfx("Ravi Kumar Mehta")
-        Form16.tbCertPassword.Text = "secret"
+        UseCertificateFile(Form16, "Ravi Kumar Mehta")
         Form16.chkEnablePrint.Checked = False
         Dim Signed = Path.Combine(Folder, "E002.pdf")
         Assert.True(Form16.SignPDF(UnsignedForm16(), Signed, "BCDPD2345G"))
@@ -95,9 +100,7 @@ Public Class SigningTests
         Dim Form16 = ShowControl(Licensed:=False)
         Assert.Contains(Messages, Function(Text) Text.Contains("not licensed"))
         Assert.Equal(0, Form16.DGCertList.Rows.Count)
-        Form16.rbUseCertFile.Checked = True
-        Form16.tbCert.Text = NewPfx("Unlicensed Signer")
-        Form16.tbCertPassword.Text = "secret"
+        UseCertificateFile(Form16, "Unlicensed Signer")
         Form16.SaveOptions()
         SBUtils.__Global.Licensed = True
         Dim Unsigned = UnsignedForm16()
@@ -111,9 +114,7 @@ Public Class SigningTests
     <Fact>
     Public Sub CreateSignsEachFormWithThePasswordFromTheChosenField()
         Dim Form16 = ShowControl()
-        Form16.rbUseCertFile.Checked = True
-        Form16.tbCert.Text = NewPfx("Ravi Kumar Mehta")
-        Form16.tbCertPassword.Text = "secret"
+        UseCertificateFile(Form16, "Ravi Kumar Mehta")
         Form16.CheckBoxAddPassword.Checked = True
         Form16.cmbPwd.Text = "PAN"
         Form16.chkShowSignOnAllPages.Checked = True
