@@ -581,6 +581,11 @@ Partial Public Class Dallalin_Form16
         cmbPwd.Enabled = CheckBoxAddPassword.Checked
     End Sub
 
+    Private Sub rbUseCertFile_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbUseCertFile.CheckedChanged, rbUseSystemCert.CheckedChanged
+        GroupBoxPFX.Visible = rbUseCertFile.Checked
+        DGCertList.Visible = Not rbUseCertFile.Checked
+    End Sub
+
     Private Sub CheckS10_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckS10.CheckedChanged
         check17_1.Enabled = CheckS10.Checked
         check17_2.Enabled = CheckS10.Checked

@@ -77,6 +77,24 @@ Public Class SigningTests
     End Sub
 
     <Fact>
+    Public Sub TheCertificateChoiceShowsTheStoreListOrTheFileBox()
+        Dim Form16 = ShowControl()
+        Form16.CheckDSC.Checked = True
+        Do Until Form16.GroupBox2.Visible
+            Form16.ButtonNext.PerformClick()
+        Loop
+        Assert.True(Form16.DGCertList.Visible)
+        Assert.False(Form16.GroupBoxPFX.Visible)
+        Form16.rbUseCertFile.PerformClick()
+        Assert.False(Form16.DGCertList.Visible)
+        Assert.True(Form16.GroupBoxPFX.Visible)
+        Form16.rbUseSystemCert.PerformClick()
+        Assert.True(Form16.DGCertList.Visible)
+        Assert.False(Form16.GroupBoxPFX.Visible)
+        Form16.ParentForm.Close()
+    End Sub
+
+    <Fact>
     Public Sub CertReadsPemFilesAndRefusesOtherFiles()
         Dim Form16 = ShowControl()
         Dim Pem = Path.Combine(Folder, "signer.pem")
