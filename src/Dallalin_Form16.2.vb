@@ -70,17 +70,21 @@ Partial Public Class Dallalin_Form16
         End Try
 
 
-        ' dgvProcess must already have at least six rows. Rows 0 to 5 hold created, total, start,
-        ' remaining, finish and elapsed time.
-        dgvProcess.Rows(2).Cells(1).Value = Format(Now(), "hh:mm:ss tt")
-        ' Maximum is set to 0 first because lowering Maximum below the current Value pulls Value
-        ' down with it, so the bar restarts at 0 before the new row count becomes the maximum.
-        ProgressBar1.Maximum = 0
-        ProgressBar1.Maximum = gSelectedRecs.Rows.Count
-        ProgressBar1.Minimum = 0
+        ' This runs on the worker's own thread, so the controls are set through Invoke, on the thread
+        ' that made them.
+        Me.Invoke(Sub()
+                      ' dgvProcess must already have at least six rows. Rows 0 to 5 hold created, total, start,
+                      ' remaining, finish and elapsed time.
+                      dgvProcess.Rows(2).Cells(1).Value = Format(Now(), "hh:mm:ss tt")
+                      ' Maximum is set to 0 first because lowering Maximum below the current Value pulls Value
+                      ' down with it, so the bar restarts at 0 before the new row count becomes the maximum.
+                      ProgressBar1.Maximum = 0
+                      ProgressBar1.Maximum = gSelectedRecs.Rows.Count
+                      ProgressBar1.Minimum = 0
+                  End Sub)
         sRptCount = 0
         Dim StarTime As Date = Now
-        lblStatus.Text = "Applying settings ..."
+        Me.Invoke(Sub() lblStatus.Text = "Applying settings ...")
         Application.DoEvents()
 
         If Not GetOptions() Then
@@ -98,7 +102,7 @@ Partial Public Class Dallalin_Form16
 
         End If
 
-        lblStatus.Text = "Getting certificate details ..."
+        Me.Invoke(Sub() lblStatus.Text = "Getting certificate details ...")
         Application.DoEvents()
         ' This exception is outside any Try. BackgroundWorker hands it to RunWorkerCompleted,
         ' which then closes the form.
@@ -109,7 +113,7 @@ Partial Public Class Dallalin_Form16
             End If
         End If
 
-        lblStatus.Text = "Checking disk space ..."
+        Me.Invoke(Sub() lblStatus.Text = "Checking disk space ...")
         Application.DoEvents()
 
 
@@ -121,16 +125,18 @@ Partial Public Class Dallalin_Form16
                         gSchemaTableDeductor.Rows(0).Item("AreaLocalityTalukaSubdivision").ToString & gSchemaTableDeductor.Rows(0).Item("TownCityDistrict").ToString & _
                         gSchemaTableDeductor.Rows(0).Item("StateoftheDeductorEmployerSeller").ToString & gSchemaTableDeductor.Rows(0).Item("PINoftheDeductorEmployerSeller").ToString & "^"
 
-        If gDeductorString <> "" Then
+        If gDeductorString <> "^" Then
             'Continue
         Else
             MsgBox("Unable to load deductor details for myITreturn string.", MsgBoxStyle.Critical)
             e.Cancel = True
             Exit Sub
         End If
-        ProgressBar1.Maximum = 0
-        ProgressBar1.Maximum = gSelectedRecs.Rows.Count
-        ProgressBar1.Minimum = 0
+        Me.Invoke(Sub()
+                      ProgressBar1.Maximum = 0
+                      ProgressBar1.Maximum = gSelectedRecs.Rows.Count
+                      ProgressBar1.Minimum = 0
+                  End Sub)
 
         Select Case gPwd
             Case "PAN"
@@ -143,17 +149,19 @@ Partial Public Class Dallalin_Form16
                 gPwd = "SecurityFld"
         End Select
 
-        lblStatus.Text = "Please wait starting ..."
-        Me.Text = "Please wait starting ..."
-        dgvProcess.Rows(0).Cells(1).Value = ""
-        dgvProcess.Rows(1).Cells(1).Value = ""
+        Me.Invoke(Sub()
+                      lblStatus.Text = "Please wait starting ..."
+                      Me.Text = "Please wait starting ..."
+                      dgvProcess.Rows(0).Cells(1).Value = ""
+                      dgvProcess.Rows(1).Cells(1).Value = ""
+                  End Sub)
         Application.DoEvents()
 
         Dim StartTime1 As Date = Now
-        lblStatus.Text = "Loading Form16 ..."
+        Me.Invoke(Sub() lblStatus.Text = "Loading Form16 ...")
         Try
             ' The template is decrypted into the temp folder for Crystal to load. It is deleted
-            ' after the loop.
+            ' when the loop ends, however it ends.
             Dallalin_Class_EncryptDecrypt.Decrypt(sTemplatePath & "NewForm16_2009.Sef", TempReportPath, gSEFPassword, False)
             Application.DoEvents()
             report.Load(TempReportPath)
@@ -235,7 +243,7 @@ Partial Public Class Dallalin_Form16
                     Exit Sub
                 End If
 
-                lblStatus.Text = "Reading Data ..."
+                Me.Invoke(Sub() lblStatus.Text = "Reading Data ...")
                 Application.DoEvents()
 
                 ' The link is built only when the stored string does not already contain
@@ -244,8 +252,10 @@ Partial Public Class Dallalin_Form16
                     Call CreatemyITreturnLink(gSelectedRecs.Rows(i).Item("EmpCode").ToString, gSelectedRecs.Rows(i).Item("MITRPart").ToString)
                 End If
 
-                Me.Text = i & "/" & gSelectedRecs.Rows.Count
-                lblStatus.Text = "Creating Form16 ..."
+                Me.Invoke(Sub()
+                              Me.Text = i & "/" & gSelectedRecs.Rows.Count
+                              lblStatus.Text = "Creating Form16 ..."
+                          End Sub)
                 Application.DoEvents()
 
                 gPreEmplrIncome = gSelectedRecs.Rows(i).Item("PreEmplrIncome").ToString
@@ -263,7 +273,7 @@ Partial Public Class Dallalin_Form16
                         Else
                             PassStr = ""
                         End If
-                        lblStatus.Text = "Signing Form16 ..."
+                        Me.Invoke(Sub() lblStatus.Text = "Signing Form16 ...")
                         Application.DoEvents()
                         ' A signing failure ends the whole run. Later records are not processed
                         ' and no completion message is shown.
@@ -273,11 +283,11 @@ Partial Public Class Dallalin_Form16
                         End If
                     End If
 
-                    lblStatus.Text = "Updating Record ..."
+                    Me.Invoke(Sub() lblStatus.Text = "Updating Record ...")
                     Application.DoEvents()
                     gUpdateTable.Rows.Add()
                     gUpdateTable.Rows(UpDateCount).Item("EmpNo") = sEmpCode
-                    gUpdateTable.Rows(UpDateCount).Item("PDFFilePath") = Ofile
+                    gUpdateTable.Rows(UpDateCount).Item("PDFFilePath") = IIf(gSign, Ofile, Ifile)
                     gUpdateTable.Rows(UpDateCount).Item("Password") = PassStr
                     ' The time is in 12-hour form with AM/PM.
                     gUpdateTable.Rows(UpDateCount).Item("Status") = "Created on " & Format(Now, "dd/MM/yyyy hh:mm tt")
@@ -297,31 +307,30 @@ Partial Public Class Dallalin_Form16
                 ' second gives 0, and then the remaining-time cell is not updated.
                 Dim p As Double = DateDiff(DateInterval.Second, StartTime1, Now)
 
-                ProgressBar1.Value += 1
-                dgvProcess.Rows(0).Cells(1).Value = sRptCount
-                Me.Text = sRptCount & "/" & gSelectedRecs.Rows.Count
-                dgvProcess.Rows(1).Cells(1).Value = gSelectedRecs.Rows.Count
+                Me.Invoke(Sub()
+                              ProgressBar1.Value += 1
+                              dgvProcess.Rows(0).Cells(1).Value = sRptCount
+                              Me.Text = sRptCount & "/" & gSelectedRecs.Rows.Count
+                              dgvProcess.Rows(1).Cells(1).Value = gSelectedRecs.Rows.Count
 
-                Application.DoEvents()
-                ' The remaining time is rows left times this record's time. For example, with 100
-                ' rows, 10 created and p = 3, that is (100 - 10) * 3 = 270 seconds.
-                If p > 0 Then dgvProcess.Rows(3).Cells(1).Value = SecondsToText((gSelectedRecs.Rows.Count - sRptCount) * p)
-                ' Both branches give the same finish time. AddMinutes takes a fractional value, so
-                ' 270 seconds becomes 4.5 minutes.
-                If ((gSelectedRecs.Rows.Count - sRptCount) * p > 60) Then
-                    dgvProcess.Rows(4).Cells(1).Value = Format(Now.AddMinutes((gSelectedRecs.Rows.Count - sRptCount) * p / 60), "hh:mm:ss tt")
-                Else
-                    dgvProcess.Rows(4).Cells(1).Value = Format(Now.AddSeconds((gSelectedRecs.Rows.Count - sRptCount) * p), "hh:mm:ss tt")
-                End If
-                dgvProcess.Rows(5).Cells(1).Value = SecondsToText(DateDiff(DateInterval.Second, StarTime, Now)) 'formating time
-                lblStatus.Text = "Form16 Created"
+                              Application.DoEvents()
+                              ' The remaining time is rows left times this record's time. For example, with 100
+                              ' rows, 10 created and p = 3, that is (100 - 10) * 3 = 270 seconds.
+                              If p > 0 Then dgvProcess.Rows(3).Cells(1).Value = SecondsToText((gSelectedRecs.Rows.Count - sRptCount) * p)
+                              ' Both branches give the same finish time. AddMinutes takes a fractional value, so
+                              ' 270 seconds becomes 4.5 minutes.
+                              If ((gSelectedRecs.Rows.Count - sRptCount) * p > 60) Then
+                                  dgvProcess.Rows(4).Cells(1).Value = Format(Now.AddMinutes((gSelectedRecs.Rows.Count - sRptCount) * p / 60), "hh:mm:ss tt")
+                              Else
+                                  dgvProcess.Rows(4).Cells(1).Value = Format(Now.AddSeconds((gSelectedRecs.Rows.Count - sRptCount) * p), "hh:mm:ss tt")
+                              End If
+                              dgvProcess.Rows(5).Cells(1).Value = SecondsToText(DateDiff(DateInterval.Second, StarTime, Now)) 'formating time
+                              lblStatus.Text = "Form16 Created"
+                          End Sub)
                 Application.DoEvents() 'show status
 
 NextRecord:
             Next
-
-            report.Close()
-            If File.Exists(TempReportPath) Then File.Delete(TempReportPath)
 
             Dim EndTime As Date = Now
 
@@ -336,7 +345,7 @@ NextRecord:
                 End If
             Else
                 If MsgBox("Finished generating forms. Time taken " & SecondsToText(Seconds) & ". Click 'Yes' to open the Form16 folder.", vbYesNo + MsgBoxStyle.Information) = MsgBoxResult.Yes Then
-                    Process.Start(gSignedPath)
+                    Process.Start(IIf(gSign, gSignedPath, gUnsignedPath))
                 End If
 
                 ' Cancel is set here even when every form was created. The completed handler
@@ -351,6 +360,9 @@ NextRecord:
                     ex.StackTrace & vbCrLf & ex.Source & vbCrLf)
             e.Cancel = True
             Exit Sub
+        Finally
+            report.Close()
+            If File.Exists(TempReportPath) Then File.Delete(TempReportPath)
         End Try
 
     End Sub

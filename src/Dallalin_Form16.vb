@@ -304,12 +304,12 @@ Partial Public Class Dallalin_Form16
             Try
                 Document.Open(F)
                 Try
-                    ' Exit Function here still runs both Finally blocks, so the document is closed
-                    ' with bRes False and the stream is closed.
+                    ' Exit Try here still runs both Finally blocks, so the document is closed
+                    ' with bRes False and the stream is closed; the temp file is deleted below.
                     If (Document.Encrypted) Then
                         MessageBox.Show("The document is encrypted and cannot be signed", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         SignPDF = False
-                        Exit Function
+                        Exit Try
                     End If
                     ' The signature and the encryption handler must both be attached before
                     ' SignAndEncrypt, which applies them together in one pass.
@@ -440,7 +440,7 @@ Partial Public Class Dallalin_Form16
             PublicKeyHandler.SignatureType = TSBPDFPublicKeySignatureType.pstPKCS7
             PublicKeyHandler.HashAlgorithm = SB_ALGORITHM_DGST_SHA256
             ' Cert is read again for every document; if it returns Nothing or throws, the Catch
-            ' below only shows a message and signing continues with whatever the storage holds.
+            ' below shows a message and throws again, so SignPDF fails.
             CertStorage.Add(Cert, True)
             PublicKeyHandler.CertStorage = CertStorage
             ' to be shure about cms setting lets set the custom name
@@ -448,6 +448,7 @@ Partial Public Class Dallalin_Form16
 
         Catch ex As Exception
             MsgBox("Error while adding signature. Desc:" & ex.Message)
+            Throw
         End Try
 
 
@@ -479,7 +480,11 @@ Partial Public Class Dallalin_Form16
             ' An empty password, as saved when the password option is off, lets the file open
             ' without a prompt while the permissions still apply.
             H2.UserPassword = password
-            H2.OwnerPassword = "OWNER_PASSWORD_PLACEHOLDER"
+            ' The owner password is drawn at random for each document and kept nowhere, so no one can
+            ' lift the permissions below.
+            Dim OwnerKey(15) As Byte
+            System.Security.Cryptography.RandomNumberGenerator.Create.GetBytes(OwnerKey)
+            H2.OwnerPassword = Convert.ToBase64String(OwnerKey)
 
             ' Everything is enabled first and selected rights are then cleared; any permission not
             ' cleared below stays on.

@@ -76,16 +76,11 @@ Friend Module Host
         Form16.tbSourceFolder.Text = Path.Combine(Folder, "Unsigned")
         Form16.tbDestFolder.Text = Path.Combine(Folder, "Signed")
         Dim HostForm = Form16.ParentForm
-        Dim Worked As New Threading.ManualResetEvent(False)
-        AddHandler Form16.BackgroundWorker1.DoWork, Sub() Worked.Set()
         For Page = 1 To 10
             Form16.ButtonNext.PerformClick()
             If Form16.BackgroundWorker1.IsBusy Then Exit For
             Application.DoEvents()
         Next
-        ' The worker sets the controls from its own thread, and Mono's painting breaks when the UI thread
-        ' paints at the same time, so the UI thread waits without painting until the worker is done.
-        Worked.WaitOne(TimeSpan.FromSeconds(60))
         WaitFor(Function() Not HostForm.Visible)
     End Sub
 

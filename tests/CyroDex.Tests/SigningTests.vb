@@ -34,13 +34,20 @@ Public Class SigningTests
         Dim Form16 = ShowControl()
         UseCertificateFile(Form16, "Ravi Kumar Mehta")
         Form16.chkEnablePrint.Checked = False
+        Dim Unsigned = UnsignedForm16()
         Dim Signed = Path.Combine(Folder, "E002.pdf")
-        Assert.True(Form16.SignPDF(UnsignedForm16(), Signed, "BCDPD2345G"))
+        Assert.True(Form16.SignPDF(Unsigned, Signed, "BCDPD2345G"))
         Assert.Throws(Of BadPasswordException)(Function() New PdfReader(Signed))
         Dim Reader As New PdfReader(Signed, Encoding.UTF8.GetBytes("BCDPD2345G"))
         Assert.Equal(0, Reader.Permissions And PdfWriter.ALLOW_PRINTING)
         Assert.Equal("Ravi Kumar Mehta", VerifiedSigner(Reader))
         Assert.Contains("(EmpCode: E002)", PdfText(Signed, "BCDPD2345G"))
+
+        ' Signed again with the same password, the form gets an owner password of its own.
+        Dim Second = Path.Combine(Folder, "E002-second.pdf")
+        Assert.True(Form16.SignPDF(Unsigned, Second, "BCDPD2345G"))
+        Dim OwnerEntries = {Signed, Second}.Select(Function(Pdf) RegularExpressions.Regex.Match(Encoding.GetEncoding(28591).GetString(File.ReadAllBytes(Pdf)), "/O\s*\(.*?\)\s*/U", RegularExpressions.RegexOptions.Singleline).Value).ToArray
+        Assert.NotEqual(OwnerEntries(0), OwnerEntries(1))
 
         ' A signed and encrypted form is refused, and the output is not written.
         Dim Again = Path.Combine(Folder, "again.pdf")

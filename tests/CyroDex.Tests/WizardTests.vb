@@ -47,10 +47,17 @@ Public Class WizardTests
                                              Table.Rows.Add(Table.NewRow)
                                          End Sub)
         Form16.CheckDSC.Checked = False
+        ' The worker sets the status and the progress grid on the thread that made them.
+        Dim SetFrom As New HashSet(Of Threading.Thread)
+        AddHandler Form16.lblStatus.TextChanged, Sub() SetFrom.Add(Threading.Thread.CurrentThread)
+        AddHandler Form16.dgvProcess.CellValueChanged, Sub() SetFrom.Add(Threading.Thread.CurrentThread)
         CreateForms(Form16)
+        Assert.Equal({Threading.Thread.CurrentThread}, SetFrom)
         ' E001 is the authorised person's own record, and the last record is blank.
         Assert.Equal({"E002[BCDPD2345G].pdf", "E003[CDEPS3456H].pdf"}, Directory.GetFiles(Path.Combine(Folder, "Unsigned")).Select(AddressOf Path.GetFileName).OrderBy(Function(Name) Name))
         Assert.Equal({"E002", "E003"}, Form16.Dallalin_Output.Rows.Cast(Of DataRow).Select(Function(Row) Row("EmpNo")))
+        ' Unsigned, each form is where the output says.
+        Assert.True(File.Exists(Form16.Dallalin_Output.Rows(0)("PDFFilePath")))
         Assert.StartsWith("Created on ", Form16.Dallalin_Output.Rows(0)("Status"))
         Dim Log = File.ReadAllText(gLogfile)
         Assert.Contains("E002" & vbTab & "BCDPD2345G" & vbTab & "Anita Desai", Log)
