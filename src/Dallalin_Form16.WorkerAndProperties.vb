@@ -23,12 +23,9 @@ Partial Public Class Dallalin_Form16
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
 
-        Dim BlnContinue As Boolean = True
-        Dim index As Integer = 0
-        Dim DeptName As String = ""
+        Dim PANPart As String = ""
         Dim sPDFName As String = ""
         Dim TempReportPath As String = ""
-        Dim AppText As String
 
         If gSelectedRecs.Rows.Count = 0 Then
             MsgBox("Unable to create form16 the temporary table (gSelectedRecs) does'nt contain any rows.")
@@ -47,11 +44,6 @@ Partial Public Class Dallalin_Form16
         Catch ex As Exception
 
         End Try
-
-        AppText = "Dallalin Digital Form16 Generator"
-        AppText = AppText & vbCrLf & "*****************************"
-        AppText = AppText & vbCrLf & "Emp Serial No" & vbTab & "Pan" & vbTab & "Name" & vbTab & "Date & Time"
-        AppText = AppText & vbCrLf & "------------------------------------------------------------------------"
 
         Try
             thrCreateForm16 = Thread.CurrentThread
@@ -83,7 +75,7 @@ Partial Public Class Dallalin_Form16
                       ProgressBar1.Minimum = 0
                   End Sub)
         sRptCount = 0
-        Dim StarTime As Date = Now
+        Dim RunStartTime As Date = Now
         Me.Invoke(Sub() lblStatus.Text = "Applying settings ...")
         Application.DoEvents()
 
@@ -157,7 +149,7 @@ Partial Public Class Dallalin_Form16
                   End Sub)
         Application.DoEvents()
 
-        Dim StartTime1 As Date = Now
+        Dim RecordStartTime As Date = Now
         Me.Invoke(Sub() lblStatus.Text = "Loading Form16 ...")
         Try
             ' The template is decrypted into the temp folder for Crystal to load. It is deleted
@@ -188,14 +180,13 @@ Partial Public Class Dallalin_Form16
         ' move in step with Rows.Add.
         gUpdateTable.Rows.Clear()
         Dim UpDateCount As Integer = 0
-        Dim Header As String
+        Dim ErrorText As String
         Try
 
 
             'Loop gSelectedRecs table
             For i As Integer = 0 To (gSelectedRecs.Rows.Count - 1)
-                index = index + 1
-                StartTime1 = Now
+                RecordStartTime = Now
                 If BackgroundWorker1.CancellationPending Then
                     e.Cancel = True
                     Exit Sub
@@ -216,8 +207,8 @@ Partial Public Class Dallalin_Form16
                     Case "System"
                         ' With EmpCode "E101" and PAN "P1" the name becomes "E101[P1].pdf". With
                         ' no PAN it is "E101.pdf".
-                        DeptName = IIf(Trim(gSelectedRecs.Rows(i).Item("PAN").ToString) = "", "", "[" & gSelectedRecs.Rows(i).Item("PAN").ToString & "]")
-                        sPDFName = gSelectedRecs.Rows(i).Item("EmpCode").ToString & DeptName & ".pdf"
+                        PANPart = IIf(Trim(gSelectedRecs.Rows(i).Item("PAN").ToString) = "", "", "[" & gSelectedRecs.Rows(i).Item("PAN").ToString & "]")
+                        sPDFName = gSelectedRecs.Rows(i).Item("EmpCode").ToString & PANPart & ".pdf"
                 End Select
                 sPDFName = ReplaceCharsinFilename(sPDFName)
                 If Not Directory.Exists(gUnsignedPath) Then Directory.CreateDirectory(gUnsignedPath)
@@ -259,10 +250,10 @@ Partial Public Class Dallalin_Form16
                 Application.DoEvents()
 
                 gPreEmplrIncome = gSelectedRecs.Rows(i).Item("PreEmplrIncome").ToString
-                Header = GenerateForm16(sEmpCode, Ifile)
+                ErrorText = GenerateForm16(sEmpCode, Ifile)
 
                 ' GenerateForm16 returns an empty string on success and error text otherwise.
-                If Header = "" Then
+                If ErrorText = "" Then
                     'Create row for update table only if form16 create successfully
                     sRptCount = sRptCount + 1
                     If gSign Then
@@ -296,8 +287,8 @@ Partial Public Class Dallalin_Form16
                     'Write emp serial no, name, date  in log file
                     My.Computer.FileSystem.WriteAllText(gLogfile, vbCrLf & Trim(sEmpCode & vbTab & gSelectedRecs.Rows(i).Item("PAN").ToString) & vbTab & Trim(gSelectedRecs.Rows(i).Item("EmpName").ToString) & vbTab & Now, True)
                 Else
-                    MsgBox("Form16 not created for : " & sEmpCode & ". Error : " & Header)
-                    My.Computer.FileSystem.WriteAllText(System.IO.Path.GetTempPath & "\Form16Error.log", vbCrLf & sEmpCode & " - " & Header, True)
+                    MsgBox("Form16 not created for : " & sEmpCode & ". Error : " & ErrorText)
+                    My.Computer.FileSystem.WriteAllText(System.IO.Path.GetTempPath & "\Form16Error.log", vbCrLf & sEmpCode & " - " & ErrorText, True)
                     ' A failed record jumps past the progress and estimate updates, so the bar
                     ' does not reach Maximum when any form fails.
                     GoTo NextRecord
@@ -305,7 +296,7 @@ Partial Public Class Dallalin_Form16
 
                 ' This is whole seconds for this record only. A record that takes less than a
                 ' second gives 0, and then the remaining-time cell is not updated.
-                Dim p As Double = DateDiff(DateInterval.Second, StartTime1, Now)
+                Dim RecordSeconds As Double = DateDiff(DateInterval.Second, RecordStartTime, Now)
 
                 Me.Invoke(Sub()
                               ProgressBar1.Value += 1
@@ -315,16 +306,16 @@ Partial Public Class Dallalin_Form16
 
                               Application.DoEvents()
                               ' The remaining time is rows left times this record's time. For example, with 100
-                              ' rows, 10 created and p = 3, that is (100 - 10) * 3 = 270 seconds.
-                              If p > 0 Then dgvProcess.Rows(3).Cells(1).Value = SecondsToText((gSelectedRecs.Rows.Count - sRptCount) * p)
+                              ' rows, 10 created and RecordSeconds = 3, that is (100 - 10) * 3 = 270 seconds.
+                              If RecordSeconds > 0 Then dgvProcess.Rows(3).Cells(1).Value = SecondsToText((gSelectedRecs.Rows.Count - sRptCount) * RecordSeconds)
                               ' Both branches give the same finish time. AddMinutes takes a fractional value, so
                               ' 270 seconds becomes 4.5 minutes.
-                              If ((gSelectedRecs.Rows.Count - sRptCount) * p > 60) Then
-                                  dgvProcess.Rows(4).Cells(1).Value = Format(Now.AddMinutes((gSelectedRecs.Rows.Count - sRptCount) * p / 60), "hh:mm:ss tt")
+                              If ((gSelectedRecs.Rows.Count - sRptCount) * RecordSeconds > 60) Then
+                                  dgvProcess.Rows(4).Cells(1).Value = Format(Now.AddMinutes((gSelectedRecs.Rows.Count - sRptCount) * RecordSeconds / 60), "hh:mm:ss tt")
                               Else
-                                  dgvProcess.Rows(4).Cells(1).Value = Format(Now.AddSeconds((gSelectedRecs.Rows.Count - sRptCount) * p), "hh:mm:ss tt")
+                                  dgvProcess.Rows(4).Cells(1).Value = Format(Now.AddSeconds((gSelectedRecs.Rows.Count - sRptCount) * RecordSeconds), "hh:mm:ss tt")
                               End If
-                              dgvProcess.Rows(5).Cells(1).Value = SecondsToText(DateDiff(DateInterval.Second, StarTime, Now)) 'formating time
+                              dgvProcess.Rows(5).Cells(1).Value = SecondsToText(DateDiff(DateInterval.Second, RunStartTime, Now)) 'formating time
                               lblStatus.Text = "Form16 Created"
                           End Sub)
                 Application.DoEvents() 'show status
@@ -332,10 +323,7 @@ Partial Public Class Dallalin_Form16
 NextRecord:
             Next
 
-            Dim EndTime As Date = Now
-
-            Dim iDiff As Long = DateDiff(DateInterval.Second, StarTime, EndTime)
-            Dim Seconds As Double = Val(iDiff.ToString)
+            Dim Seconds As Double = DateDiff(DateInterval.Second, RunStartTime, Now)
 
             ' sRptCount counts only created forms. Blank rows and a skipped authoriser record also
             ' lead to this branch, even with no error logged.
