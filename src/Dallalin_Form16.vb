@@ -12,7 +12,7 @@ Partial Public Class Dallalin_Form16
     Inherits System.Windows.Forms.UserControl
 
     Dim groupStage As Integer
-    Dim F As Stream
+    Dim TmpStream As Stream
     Dim sWchbtnPressed As String
     Dim SystemStore As TElWinCertStorage
     Dim Document As TElPDFDocument
@@ -67,11 +67,9 @@ Partial Public Class Dallalin_Form16
     Friend WithEvents lblVersion As System.Windows.Forms.Label
 
     Public Sub SaveOptions()
-        Dim dtOptions As New DataTable
         ' Clone copies only the schema, so the table starts with no rows.
-        dtOptions = gOptionsDt.Clone
+        Dim dtOptions As DataTable = gOptionsDt.Clone
         Dim IsSalaryAnnxOrTable As Boolean = False
-        Dim strUnmasked As String = ""
         Dim Pwd As String
         Dim row As DataRow
 
@@ -133,7 +131,7 @@ Partial Public Class Dallalin_Form16
         End Try
     End Sub
 
-    Private Sub FormPreForm16_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub Dallalin_Form16_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         lblVersion.Text = "Version: " & GetExecutingAssembly.GetName.Version.ToString
         Me.Text = "Configure your Form 16"
         ' Needs the combo to hold at least four items, or this throws.
@@ -158,10 +156,10 @@ Partial Public Class Dallalin_Form16
 
             ' Before anything is saved, the designer's defaults are saved and loaded back.
             If Not File.Exists(gOptionsPath) Then SaveOptions()
-            Dim Str As String = Load_Options()
+            Dim LoadError As String = Load_Options()
             ' dt is assigned only when Load_Options returns an empty string; otherwise it keeps
             ' its earlier value.
-            If Str = "" Then
+            If LoadError = "" Then
                 dt = gOptionsDt
             End If
             txt12BAText1.Text = "I," & UCase(gAuthSignatory) & ", son / daughter of " & UCase(gAuthPersonFather) & ", working as " & UCase(gAuthPersonDesignation) & ", do hereby declare on behalf of " & UCase(DeductorName)
@@ -300,9 +298,9 @@ Partial Public Class Dallalin_Form16
         Try
             My.Resources.ResourceManager.ReleaseAllResources()
             System.IO.File.Copy(InputFileName, strTmpFile, True)
-            F = New FileStream(strTmpFile, FileMode.Open, FileAccess.ReadWrite)
+            TmpStream = New FileStream(strTmpFile, FileMode.Open, FileAccess.ReadWrite)
             Try
-                Document.Open(F)
+                Document.Open(TmpStream)
                 Try
                     ' Exit Try here still runs both Finally blocks, so the document is closed
                     ' with bRes False and the stream is closed; the temp file is deleted below.
@@ -316,15 +314,15 @@ Partial Public Class Dallalin_Form16
                     AddSignature(Document)
                     SetEncryptionHandler(Document, passStr)
                     Document.SignAndEncrypt()
-                    F.Flush()
+                    TmpStream.Flush()
                     bRes = True
                 Finally
                     'We must be very careful and delete the output file if the exception is raised when signing the document.
                     Document.Close(bRes)
                 End Try
             Finally
-                F.Close()
-                F.Dispose()
+                TmpStream.Close()
+                TmpStream.Dispose()
             End Try
         Catch ExA As Exception
             MessageBox.Show("Error: " & ExA.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -355,31 +353,31 @@ Partial Public Class Dallalin_Form16
 
             cert1 = New TElX509Certificate()
             Try
-                Dim F = New FileStream(tbCert.Text, FileMode.Open)
+                Dim CertStream = New FileStream(tbCert.Text, FileMode.Open)
                 Try
                     ' Format detection reads from the stream, so the position must go back to 0
                     ' before loading.
-                    Dim certFormat = TElX509Certificate.DetectCertFileFormat(F)
-                    F.Position = 0
+                    Dim certFormat = TElX509Certificate.DetectCertFileFormat(CertStream)
+                    CertStream.Position = 0
                     ' Each case number goes with the loader it calls; any other value means the
                     ' file is not a supported certificate and Nothing is returned.
                     Select Case certFormat
                         Case 1
-                            cert1.LoadFromStream(F, 0)
+                            cert1.LoadFromStream(CertStream, 0)
                         Case 2
-                            cert1.LoadFromStreamPEM(F, tbCertPassword.Text, 0)
+                            cert1.LoadFromStreamPEM(CertStream, tbCertPassword.Text, 0)
                         Case 3
-                            cert1.LoadFromStreamPFX(F, tbCertPassword.Text, 0)
+                            cert1.LoadFromStreamPFX(CertStream, tbCertPassword.Text, 0)
                         Case Else
                             MessageBox.Show("Failed to load certificate", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                            CType(cert1, IDisposable).Dispose()
+                            cert1.Dispose()
                             Return Nothing
                     End Select
                 Finally
-                    F.Close()
+                    CertStream.Close()
                 End Try
             Catch
-                CType(cert1, IDisposable).Dispose()
+                cert1.Dispose()
                 cert1 = Nothing
                 Throw
             End Try
@@ -392,7 +390,6 @@ Partial Public Class Dallalin_Form16
             ' refreshing the store without refilling the grid would pick a different certificate.
             Dim storeCert = SystemStore.Certificates(DGCertList.CurrentCell.RowIndex)
             If Not (storeCert Is Nothing) Then
-                Dim t = storeCert.ValidFrom
                 cert1 = New TElX509Certificate()
                 ' The second argument asks for the private key to be copied as well, which signing
                 ' needs.
@@ -453,52 +450,40 @@ Partial Public Class Dallalin_Form16
 
 
     End Sub
-    Public Sub SetEncryptionHandler(ByVal Document1 As TElPDFDocument, ByVal password As String)
+    Public Sub SetEncryptionHandler(ByVal Document As TElPDFDocument, ByVal password As String)
         Try
-            Dim StreamEncryptionAlgorithm As Integer
-            Dim StringEncryptionAlgorithm As Integer
-            Dim StreamEncryptionKeyBits As Integer
-            Dim StringEncryptionKeyBits As Integer
-            Dim H As TElPDFSecurityHandler = New TElPDFSecurityHandler()
-            Dim H2 As TElPDFPasswordSecurityHandler = New TElPDFPasswordSecurityHandler()
-            ' H and H2 are the same object, so every setting made through H applies to the
-            ' password handler attached to the document.
-            H = H2
-            Document1.EncryptionHandler = H
+            Dim PasswordHandler As New TElPDFPasswordSecurityHandler()
+            Document.EncryptionHandler = PasswordHandler
 
-            H.EncryptMetadata = True
-            StreamEncryptionAlgorithm = SB_ALGORITHM_CNT_AES128
-            StringEncryptionAlgorithm = SB_ALGORITHM_CNT_AES128
-            StreamEncryptionKeyBits = 128
-            StringEncryptionKeyBits = 128
-            H.StreamEncryptionAlgorithm = StreamEncryptionAlgorithm
-            H.StringEncryptionAlgorithm = StringEncryptionAlgorithm
+            PasswordHandler.EncryptMetadata = True
+            PasswordHandler.StreamEncryptionAlgorithm = SB_ALGORITHM_CNT_AES128
+            PasswordHandler.StringEncryptionAlgorithm = SB_ALGORITHM_CNT_AES128
 
-            H.StreamEncryptionKeyBits = StreamEncryptionKeyBits
-            H.StringEncryptionKeyBits = StringEncryptionKeyBits
+            PasswordHandler.StreamEncryptionKeyBits = 128
+            PasswordHandler.StringEncryptionKeyBits = 128
 
             ' An empty password, as saved when the password option is off, lets the file open
             ' without a prompt while the permissions still apply.
-            H2.UserPassword = password
+            PasswordHandler.UserPassword = password
             ' The owner password is drawn at random for each document and kept nowhere, so no one can
             ' lift the permissions below.
             Dim OwnerKey(15) As Byte
             System.Security.Cryptography.RandomNumberGenerator.Create.GetBytes(OwnerKey)
-            H2.OwnerPassword = Convert.ToBase64String(OwnerKey)
+            PasswordHandler.OwnerPassword = Convert.ToBase64String(OwnerKey)
 
             ' Everything is enabled first and selected rights are then cleared; any permission not
             ' cleared below stays on.
-            H2.Permissions.EnableAll()
+            PasswordHandler.Permissions.EnableAll()
             If Not chkEnablePrint.Checked Then
-                H2.Permissions.HighQualityPrint = False
-                H2.Permissions.LowQualityPrint = False
+                PasswordHandler.Permissions.HighQualityPrint = False
+                PasswordHandler.Permissions.LowQualityPrint = False
             End If
-            H2.Permissions.Annotations = False
-            H2.Permissions.Modify = False
-            H2.Permissions.Assemble = False
-            H2.Permissions.Extract = False
-            H2.Permissions.ExtractAcc = False
-            H2.Permissions.FillInForms = False
+            PasswordHandler.Permissions.Annotations = False
+            PasswordHandler.Permissions.Modify = False
+            PasswordHandler.Permissions.Assemble = False
+            PasswordHandler.Permissions.Extract = False
+            PasswordHandler.Permissions.ExtractAcc = False
+            PasswordHandler.Permissions.FillInForms = False
 
         Catch ex As Exception
             MsgBox("Error: at encryption. Desc:" & ex.Message)
